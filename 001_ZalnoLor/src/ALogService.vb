@@ -1,0 +1,3 @@
+Public MustInherit Class ALogService
+	Public MustOverride Sub Log(ByVal msg As String)
+End Class

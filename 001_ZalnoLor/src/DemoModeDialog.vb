@@ -1,0 +1,10 @@
+Public Class DemoModeDialog
+
+    ''' <summary>
+    ''' Close on a modal form leaves DialogResult as Cancel.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Me.Close()
+    End Sub
+
+End Class
