@@ -1,6 +1,11 @@
 Namespace Data
 Public Class CatBrokenPart
     Inherits CatComp
+
+    Public Sub New(ByRef product As ProductStructureTypeLib.Product)
+        MyBase.New(product, Nothing)
+    End Sub
+
     ''' <summary>
     ''' Skips the base setup: no document, file or registry entry, so FileName is empty.
     ''' </summary>

@@ -1,6 +1,11 @@
 Namespace Data
 Public Class CatBrokenProduct
     Inherits CatProduct
+
+    Public Sub New(ByRef product As ProductStructureTypeLib.Product)
+        MyBase.New(product, Nothing, Nothing)
+    End Sub
+
     Protected Overrides Sub initialize(ByRef product As ProductStructureTypeLib.Product, ByRef doc As INFITF.Document)
         m_PartName = "[BROKEN LINK]"
         m_InstanceName = product.Name

@@ -61,7 +61,7 @@ Public Module Win32
   Public Sub SendClickEvent(ByVal handle As IntPtr)
     ' SendMessage is synchronous and returns only after the target window has handled the message.
     Win32.SetForegroundWindow(handle)
-    Win32.SendMessage(handle, &HF5, IntPtr.Zero, IntPtr.Zero)
+    Win32.SendMessage(handle, CUInt(&HF5), IntPtr.Zero, IntPtr.Zero)
 
   End Sub
 

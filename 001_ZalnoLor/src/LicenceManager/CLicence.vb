@@ -102,14 +102,14 @@ Public Class CLicence
             ' This applies to app demo and network modes. The server MAC is first checked locally,
             ' and only if that fails is the remote server asked.
             If Not CNetInfo.IsRegisteredServer(m_Hash, m_SFileHeader.ServerMac) Then
-                Dim MyServer As Licence.Server
+                Dim MyServer As ZalnoLor.Licence.Server
                 Dim ServerChannel As TcpChannel
 
 
                 ' Any failure here becomes ClientNotRegisteredException: reading server.xml,
                 ' registering the channel, the ping or the remote call.
                 Try
-                    Dim ServerSerializer As New XmlSerializer(GetType(Licence.Server))
+                    Dim ServerSerializer As New XmlSerializer(GetType(ZalnoLor.Licence.Server))
                     Dim ServerXMLFile As FileStream = File.OpenRead("server.xml")
                     Dim ServerReader As XmlReader = XmlReader.Create(ServerXMLFile, New XmlReaderSettings With {.DtdProcessing = DtdProcessing.Prohibit})
                     MyServer = ServerSerializer.Deserialize(ServerReader)
@@ -126,11 +126,11 @@ Public Class CLicence
                     ChannelServices.RegisterChannel(ServerChannel, False)
 
                     Dim pinger As New Ping
-                    Dim PingR As PingReply = pinger.Send(MyServer.h)
+                    Dim PingR As PingReply = pinger.Send(MyServer.Server)
                     ' A host that does not answer ping is treated as unregistered, even if its
                     ' remoting port is reachable.
                     If PingR.Status = IPStatus.Success Then
-                        Dim LimServerRemote As IFunction = CType(Activator.GetObject(GetType(IFunction), String.Format("tcp://{0}:{1}/ZalnoLor", MyServer.h, MyServer.Port)), IFunction)
+                        Dim LimServerRemote As IFunction = CType(Activator.GetObject(GetType(IFunction), String.Format("tcp://{0}:{1}/ZalnoLor", MyServer.Server, MyServer.Port)), IFunction)
                         Dim networklist As ArrayList = LimServerRemote.Network
                         If Not CNetInfo.IsRegisteredServer(m_Hash, m_SFileHeader.ServerMac, networklist) Then
                             Throw New Exceptions.ClientNotRegisteredException
@@ -175,7 +175,7 @@ Public Class CLicence
         Try
 
 
-            Dim data As String = ADS.Read(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
+            Dim data As String = ADS.Read(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
             Dim readTime As DateTime
             If DateTime.TryParse(data, readTime) Then
                 'wenn vorheriger Start zeitlich später als der jetzige Start,
@@ -189,10 +189,10 @@ Public Class CLicence
 
             ' The time is rewritten on every successful check, so the next start compares against
             ' this one.
-            ADS.Write(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
+            ADS.Write(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
         Catch ex As Exceptions.ADSNotFoundException
             ' A missing or unreadable file is recreated without any comparison.
-            ADS.Write(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
+            ADS.Write(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & decryptData(value))
         End Try
     End Sub
 

@@ -48,7 +48,7 @@ Public Module CLicenceIO
     End Sub
 
     Private Sub writeDump(ByRef lHash As SLicenceHeaderHash)
-        Dim random As New Random(Environment.TickCount)
+        Dim random As New Random(System.Environment.TickCount)
         Dim buffer() As Byte = System.Text.Encoding.Default.GetBytes(lHash.HeaderHash)
 
         Dim dA As Integer

@@ -79,13 +79,13 @@ Namespace LicenceManager
         End Sub
 
         Private Function OpenLicenceFile() As System.IO.BinaryReader
-            Dim s As String = Environment.CurrentDirectory & "\"
+            Dim s As String = System.Environment.CurrentDirectory & "\"
 
             If Not System.IO.File.Exists(s & licFile) Then
                 Throw New ZalnoLor.LicenceManager.Exceptions.LicenceNotFoundException()
             End If
 
-            Dim stream As System.IO.FileStream = System.IO.File.OpenRead(Environment.CurrentDirectory & "\" & licFile)
+            Dim stream As System.IO.FileStream = System.IO.File.OpenRead(System.Environment.CurrentDirectory & "\" & licFile)
 
             Return New System.IO.BinaryReader(stream)
         End Function
