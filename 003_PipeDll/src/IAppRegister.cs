@@ -1,5 +1,6 @@
 using System;
 using System.IO.Pipes;
+using INFITF;
 using System.Runtime.InteropServices;
 
 namespace PipeDll
