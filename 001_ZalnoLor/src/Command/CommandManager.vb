@@ -102,7 +102,7 @@ Namespace Command
 
             'Undo
             If cmd.CanUndo = True Then
-
+                m_UndoList.Push(cmd)
             End If
 
             ' OnJobCompleted is raised for single commands as well as for queue runs.

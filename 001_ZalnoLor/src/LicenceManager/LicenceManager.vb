@@ -106,14 +106,14 @@ Namespace LicenceManager
             'MacServerHash 32
             'ClientCount 4
 
-            Dim readData() As Byte = {}
+            Dim readData() As Byte = New Byte(3) {}
 
             header = New LicenceHeader
 
             Try
-                reader.Read(header.Header, 0, 5)
-                reader.Read(header.ApplicationHash, 0, 32)
-                reader.Read(header.MacServerHash, 0, 32)
+                header.Header = reader.ReadBytes(5)
+                header.ApplicationHash = Encoding.Default.GetString(reader.ReadBytes(32))
+                header.MacServerHash = Encoding.Default.GetString(reader.ReadBytes(32))
                 reader.Read(readData, 0, 4)
 
                 header.ClientCount = Integer.Parse(Encoding.Unicode.GetString(readData))
@@ -128,10 +128,11 @@ Namespace LicenceManager
             'Client hash
 
             Dim nClients As Integer = header.ClientCount
+            clientList = New List(Of ClientChunk)
 
-            For i As Integer = 0 To nClients
+            For i As Integer = 0 To nClients - 1
                 Dim chunk As New ClientChunk
-                reader.Read(chunk.ClientMacHash, 0, 32)
+                chunk.ClientMacHash = Encoding.Default.GetString(reader.ReadBytes(32))
                 clientList.Add(chunk)
             Next
 
@@ -139,5 +140,18 @@ Namespace LicenceManager
 
     End Class
 
+''' <summary>
+''' Hashed forms of the licence data, with hashes kept as strings.
+''' </summary>
+Public Structure ClientChunk
+  Public ClientMacHash As String
+End Structure
+
+Public Structure LicenceHeader
+  Public Header As Byte()
+  Public ApplicationHash As String
+  Public MacServerHash As String
+  Public ClientCount As Integer
+End Structure
 
 End Namespace

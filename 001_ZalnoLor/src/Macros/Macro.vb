@@ -41,6 +41,7 @@ Namespace Macros
 
 		Public Sub New(ByRef fileName As String)
 			m_Filename = fileName
+			analyse()
 		End Sub
 
 		Private Sub analyse()
