@@ -14,7 +14,7 @@ Public Class ProductModelTests
         Assert.Equal("Sub", subPr.FileNameWithoutExtension)
         Assert.Same(root, subPr.Parent)
         Dim partA = Assert.IsType(Of CatPart)(subPr.Item(0))
-        Assert.Equal(Sample.Full("root/sub"), partA.Directory)
+        Assert.Equal(Sample.Full("lib"), partA.Directory)
         Assert.Equal("PartA.CATPart", partA.FileName)
         Assert.Equal("PartA.1", partA.InstanceName)
         Assert.False(partA.IsReference)
@@ -47,7 +47,7 @@ Public Class ProductModelTests
         partA.FileNameWithoutExtension = "Bügel"
 
         Assert.Equal("Buegel.CATPart", partA.FileName)
-        Assert.True(File.Exists(Sample.Full("root/sub/Buegel.CATPart")))
+        Assert.True(File.Exists(Sample.Full("lib/Buegel.CATPart")))
         Assert.Equal("Buegel.CATPart", partA.Document.Name)
 
         ' The same name only saves in place.

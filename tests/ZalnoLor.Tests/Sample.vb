@@ -5,7 +5,7 @@ Imports ProductStructureTypeLib
 ''' Builds a product in the CATIA stand-in through CATIA's own calls and loads it as the program
 ''' does (CommandManager + LoadProductCommand):
 ''' base/root/Root.CATProduct
-'''   Sub (base/root/sub/Sub.CATProduct): PartA (saved), Unsaved (never saved)
+'''   Sub (base/root/sub/Sub.CATProduct): PartA (base/lib/PartA.CATPart), Unsaved (never saved)
 '''   Bracket (base/root/Bracket.CATPart)
 '''   Bracket2, saved as base/lib/Bracket.CATPart: the same document name again
 '''   Gone (saved, then closed)
@@ -36,7 +36,7 @@ Public Module Sample
         Dim bracket2 As Product = root.Product.Products.AddNewComponent("Part", "Bracket2")
         Dim gone As Product = root.Product.Products.AddNewComponent("Product", "Gone")
 
-        DocOf(partA).SaveAs(Base & "\root\sub\PartA.CATPart")
+        DocOf(partA).SaveAs(Base & "\lib\PartA.CATPart")
         DocOf(subPr).SaveAs(Base & "\root\sub\Sub.CATProduct")
         DocOf(bracket).SaveAs(Base & "\root\Bracket.CATPart")
         DocOf(bracket2).SaveAs(Base & "\lib\Bracket.CATPart")
