@@ -3,12 +3,13 @@
 ''' clicking them away would.
 ''' </summary>
 Public Module UiHelper
-    Public Function CloseDialogs(ByVal titles As List(Of String), Optional ByVal result As DialogResult = DialogResult.OK) As IDisposable
+    Public Function CloseDialogs(ByVal titles As List(Of String), Optional ByVal result As DialogResult = DialogResult.OK, Optional ByVal answer As Action(Of Form) = Nothing) As IDisposable
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
                                        If f.Modal Then
                                            titles.Add(f.Text)
+                                           If answer IsNot Nothing Then answer(f)
                                            f.DialogResult = result
                                            f.Close()
                                        End If
