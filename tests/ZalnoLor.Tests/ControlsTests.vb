@@ -104,13 +104,13 @@ Public Class ControlsTests
     Public Sub DialogsOpenWithTheirTextsAndImages()
         Using info As New ZalnoLor.InfoDialog
             info.Show()
-            Assert.Equal("About ZalnoLor", info.Text)
+            Assert.Equal("About " & My.Application.Info.Title, info.Text)
             Assert.StartsWith("Version ", info.LabelVersion.Text)
             Assert.NotNull(info.LogoPictureBox.Image)
         End Using
         Using splash As New ZalnoLor.EngSplashScreen
             splash.Show()
-            Assert.Equal("ZalnoLor", splash.ApplicationTitle.Text)
+            Assert.Equal(My.Application.Info.Title, splash.ApplicationTitle.Text)
             Assert.NotNull(splash.MainLayoutPanel.BackgroundImage)
         End Using
         Using expired As New ZalnoLor.LicenceExpiredDialog
