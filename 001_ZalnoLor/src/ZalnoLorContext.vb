@@ -22,9 +22,9 @@ Public Class ZalnoLorContext
         AddHandler domain.UnhandledException, AddressOf UnhandledException
 
         ' Must run before Application.Run, since the catch handlers replace MainForm and Run shows
-        ' whatever form is set then.
+        ' whatever form is set then; a hash failure or the demo mode leaves no form to run.
         initLicence()
-        Application.Run(MyBase.MainForm)
+        If MyBase.MainForm IsNot Nothing Then Application.Run(MyBase.MainForm)
     End Sub
 
     Private Sub UnhandledException()
@@ -51,6 +51,7 @@ Public Class ZalnoLorContext
             ClientNotRegistered()
         Catch ex As LicenceHashException
             ' A hash failure shows no dialog and calls ExitThread instead.
+            MyBase.MainForm = Nothing
             ExitThread()
         End Try
     End Function

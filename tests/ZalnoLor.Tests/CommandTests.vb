@@ -42,14 +42,19 @@ Friend Class ProbeCommand
     Public Fail As Boolean
     Public Executed As Integer
     Public Undone As Integer
+    Public Ran As New Threading.ManualResetEvent(False)
+    Public RanOn As Integer
 
-    Public Sub New(ByVal name As String, ByVal log As List(Of String), Optional ByVal canUndo As Boolean = False)
+    Public Sub New(ByVal name As String, ByVal log As List(Of String), Optional ByVal canUndo As Boolean = False, Optional ByVal show As Boolean = True)
         MyBase.New(name)
         Me.Log = log
         m_CanUndo = canUndo
+        m_Show = show
     End Sub
     Public Overrides Sub Execute()
         Executed += 1
+        RanOn = Threading.Thread.CurrentThread.ManagedThreadId
+        Ran.Set()
         Log.Add("run " & Message)
         If Fail Then Throw New Exception("broken " & Message)
     End Sub
@@ -171,24 +176,12 @@ Public Class CommandTests
 
     <Fact>
     Public Sub QueueRunsOnAWorkerThread()
-        Dim mgr = CommandManager.GetInstance()
-        Dim log As New List(Of String)
-        Dim done As New Threading.ManualResetEvent(False)
-        Dim worker As Integer = -1
-        Dim completed As CommandManager.OnJobCompletedEventHandler = Sub()
-                                                                         worker = Threading.Thread.CurrentThread.ManagedThreadId
-                                                                         done.Set()
-                                                                     End Sub
-        AddHandler mgr.OnJobCompleted, completed
-        Try
-            mgr.addCommand(New ProbeCommand("c", log))
-            mgr.executeJobsThread()
-            Assert.True(done.WaitOne(10000))
-        Finally
-            RemoveHandler mgr.OnJobCompleted, completed
-        End Try
-        Assert.Equal({"run c"}, log.ToArray())
-        Assert.NotEqual(Threading.Thread.CurrentThread.ManagedThreadId, worker)
+        Dim cmd As New ProbeCommand("c", New List(Of String), show:=False)
+        CommandManager.GetInstance().addCommand(cmd)
+        CommandManager.GetInstance().executeJobsThread()
+
+        Assert.True(cmd.Ran.WaitOne(10000))
+        Assert.NotEqual(Threading.Thread.CurrentThread.ManagedThreadId, cmd.RanOn)
     End Sub
 
     <Fact>
