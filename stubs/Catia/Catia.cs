@@ -29,8 +29,6 @@ namespace INFITF
 
         internal Document Active { get; set; }
 
-        public int Count { get { return m_List.Count; } }
-
         /// <summary>Opens a new document of the given type ("Product" or "Part") and activates it.</summary>
         public Document Add(string type)
         {
@@ -56,8 +54,6 @@ namespace INFITF
         /// <summary>Finds an open document by its name; an unknown name throws as CATIA does.</summary>
         public Document Item(object index)
         {
-            if (index is int)
-                return m_List[(int)index - 1];
             Document doc = m_List.Find(d => d.Name == Convert.ToString(index));
             if (doc == null)
                 throw new COMException("The document " + index + " is not open");
@@ -85,14 +81,12 @@ namespace INFITF
 
         public string Name { get { return m_Name + Extension; } }
 
-        public string FullName { get { return m_Path.Length == 0 ? Name : System.IO.Path.Combine(m_Path, Name); } }
+        private string FullName { get { return System.IO.Path.Combine(m_Path, Name); } }
 
         /// <summary>The folder of the saved file, empty while the document was never saved.</summary>
         public string Path { get { return m_Path; } }
 
-        public bool Saved { get; set; }
-
-        public object Parent { get { return new Application(); } }
+        public bool Saved { get; internal set; }
 
         public void Save()
         {
@@ -194,11 +188,9 @@ namespace ProductStructureTypeLib
         public int Count { get { return m_List.Count; } }
 
         /// <summary>1-based, as automation collections are.</summary>
-        public Product Item(object index)
+        public Product Item(int index)
         {
-            if (index is string)
-                return m_List.Find(p => p.Name == (string)index);
-            return m_List[Convert.ToInt32(index) - 1];
+            return m_List[index - 1];
         }
 
         /// <summary>Creates a new document of the given type ("Product" or "Part") and inserts an instance of it.</summary>
