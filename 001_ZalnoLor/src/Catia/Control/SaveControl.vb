@@ -83,13 +83,14 @@ Namespace Catia.Control
             If Not m_RootPath Is Nothing Then root = New IO.DirectoryInfo(CStr(m_RootPath.Path)).FullName
             For Each entry As DictionaryEntry In m_PathList
                 Dim dir As String = CStr(entry.Key)
+                Dim flag As MyBoolean = CType(entry.Value, MyBoolean)
                 Select Case m_Mode
                     Case ESaveControlPath.ALL
-                        entry.Value.value = True
+                        flag.value = True
                     Case ESaveControlPath.ROOT
-                        entry.Value.value = dir.Equals(root)
+                        flag.value = dir.Equals(root)
                     Case ESaveControlPath.ROOT_SUBROOT
-                        entry.Value.value = dir.Equals(root) OrElse dir.StartsWith(root & IO.Path.DirectorySeparatorChar)
+                        flag.value = dir.Equals(root) OrElse dir.StartsWith(root & IO.Path.DirectorySeparatorChar)
                 End Select
             Next
         End Sub
