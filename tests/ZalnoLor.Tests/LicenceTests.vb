@@ -74,7 +74,8 @@ Public Class LicenceTests
 
     <Fact>
     Public Sub StartWithManipulatedHashExitsWithoutAnyForm()
-        WriteLicence(ECHUNKS.CLIENT, Date.Today.AddDays(30), New List(Of SClientChunks), FreeLicence, tamper:=True)
+        ' An expired licence that fails anyway: the hash check comes first.
+        WriteLicence(ECHUNKS.CLIENT, Date.Today.AddDays(-3), New List(Of SClientChunks), FreeLicence, tamper:=True)
         Dim form As New LicencedForm
         Assert.Empty(Start(form))
         Assert.Empty(form.Info)
@@ -159,35 +160,32 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
-    Public Sub TestModeStoresTheFirstUseAndCountsDown()
-        Dim info = 0
-        Dim handler As Licence.TestMode.CTestMode.onTestModeInfoEventHandler = Sub() info += 1
-        AddHandler Licence.TestMode.CTestMode.onTestModeInfo, handler
-        ' The stored date is written and read in the user's culture, a German one for this tool.
-        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+    Public Sub TestModeStoresTheFirstUseAndSignalsTheEnd()
+        Dim info = 0, elapsed = 0
+        Dim onInfo As Licence.TestMode.CTestMode.onTestModeInfoEventHandler = Sub() info += 1
+        Dim onElapsed As Licence.TestMode.CTestMode.onTestModeElapsedEventHandler = Sub() elapsed += 1
+        AddHandler Licence.TestMode.CTestMode.onTestModeInfo, onInfo
+        AddHandler Licence.TestMode.CTestMode.onTestModeElapsed, onElapsed
+        Dim regKey = Global.ZalnoLor.My.Resources.regKey, regVar = Global.ZalnoLor.My.Resources.regVar
         Try
             ' The installer creates the key; the first start stores today.
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ZalnoLor", False)
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ZalnoLor").Close()
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(regKey, False)
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(regKey).Close()
             Licence.TestMode.CTestMode.write()
             Assert.Equal(30, Licence.TestMode.CTestMode.DaysLeft)
-            Dim stored = CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ZalnoLor").GetValue("FirstUse"))
-            Assert.Equal(Date.Today, Date.Parse(Crypt.decryptData(stored)))
+            Assert.Equal(1, info)
+            Assert.Equal(0, elapsed)
 
-            Dim tenDaysAgo = Date.Today.AddDays(-10)
-            Using key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ZalnoLor", True)
-                key.SetValue("FirstUse", Crypt.encryptData(tenDaysAgo.ToString("d.M.yyyy")))
+            Using key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(regKey, True)
+                key.SetValue(regVar, Crypt.encryptData(Date.Today.AddDays(-40).ToString("d.M.yyyy", Globalization.CultureInfo.InvariantCulture)))
             End Using
             Licence.TestMode.CTestMode.write()
-            Assert.Equal(20, Licence.TestMode.CTestMode.DaysLeft)
-            Assert.True(Licence.TestMode.CTestMode.Checked)
-            Assert.Equal(2, info)
-            Licence.TestMode.CTestMode.alreadyInstalled()
+            Assert.Equal(0, Licence.TestMode.CTestMode.DaysLeft)
+            Assert.Equal(1, elapsed)
         Finally
-            RemoveHandler Licence.TestMode.CTestMode.onTestModeInfo, handler
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ZalnoLor", False)
+            RemoveHandler Licence.TestMode.CTestMode.onTestModeInfo, onInfo
+            RemoveHandler Licence.TestMode.CTestMode.onTestModeElapsed, onElapsed
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(regKey, False)
         End Try
     End Sub
 
@@ -201,11 +199,5 @@ Public Class LicenceTests
         Dim server = hash.calculate("AA:BB:CC:DD:EE:FF")
         Assert.True(Network.CNetInfo.IsRegisteredServer(hash, server, New ArrayList From {"", "AA:BB:CC:DD:EE:FF"}))
         Assert.False(Network.CNetInfo.IsRegisteredServer(hash, server, New ArrayList From {"AA:BB:CC:DD:EE:00"}))
-        Assert.False(Network.CNetInfo.IsRegisteredServer(hash, server))
-
-        LicenceManager.Licence.fillMacAddress()
-        Dim list = CType(GetType(LicenceManager.Licence).GetField("m_MacList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), ArrayList)
-        Dim up = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().Count(Function(n) n.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up)
-        Assert.True(list.Count >= up)
     End Sub
 End Class

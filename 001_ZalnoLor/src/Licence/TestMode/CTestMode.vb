@@ -67,7 +67,7 @@ Namespace Licence.TestMode
 		End Sub
 		Private Sub OutOfDay(ByVal check As String)
 			Dim k As New DateTime
-			If DateTime.TryParse(check, k) = False Then
+			If DateTime.TryParseExact(check, "d.M.yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, k) = False Then
 				Throw New Exception(My.Resources.msgTestMode)
 			End If
 
@@ -80,6 +80,7 @@ Namespace Licence.TestMode
 		End Sub
 
 		Private Sub testModeExpired()
+			RaiseEvent onTestModeElapsed()
 		End Sub
 
 		Private Function encryptData(ByRef _data As String) As String
