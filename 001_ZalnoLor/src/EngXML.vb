@@ -83,6 +83,7 @@ Public Class EngXML
 			End While
 		Catch e As Exception
 		End Try
+		reader.Close()
 	End Sub
 	
 	''' <summary>

@@ -93,6 +93,7 @@ Public Class EngXmlSerializer
 			Loop
 		Catch e As Exception
 		End Try		
+		reader.Close()
 	End Function
 	
 	''' <summary>
@@ -136,6 +137,7 @@ Public Class EngXmlSerializer
 			Catch e As Exception
 			End Try	
 		Next
+		reader.Close()
 	End Function
 	
 	''' <summary>

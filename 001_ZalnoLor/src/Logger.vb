@@ -26,6 +26,6 @@ Public Module Logger
 	End Sub
 
 	Public Sub [Error](ByVal msg As String, ByRef ex As Exception)
-		m_Service.Error(msg)
+		m_Service.Error(msg, ex)
 	End Sub
 End Module

@@ -26,9 +26,10 @@ Public Class ProgressCommandView
             Me.Invoke(New perfomStepDelegate(AddressOf doNextStep))
         Else
             m_Step += 1
+            ' Started with 0 means the size is not known: the steps are taken without a percentage.
+            If m_Count = 0 Then Return
             ' VB "/" divides as floating point: with count 8 after 3 steps, 3/8*100 = 37.5, the
-            ' bar gets 37 and the text shows "37.5 %". Started must set the count before the first
-            ' step.
+            ' bar gets 37 and the text shows "37.5 %".
             Dim value As Single = (m_Step / m_Count) * 100
             Dim realValue As Integer = Int(value)
             ' The bar is set only when the whole-number percent changes; the text updates on every

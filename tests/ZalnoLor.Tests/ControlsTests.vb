@@ -53,18 +53,37 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    Private Shared Function Describe(ByVal comp As ZalnoLor.Data.CatComp) As String
+        If Not TypeOf comp Is ZalnoLor.Data.CatProduct Then Return comp.PartName
+        Return comp.PartName & "(" & String.Join(",", CType(comp, ZalnoLor.Data.CatProduct).Items.Cast(Of ZalnoLor.Data.CatComp)().Select(AddressOf Describe)) & ")"
+    End Function
+
     <Fact>
-    Public Sub StatusManagerPutsItsLabelsOnTheStripOnce()
+    Public Sub QueuedLoadWithACommandViewShownBuildsTheFullTree()
+        Dim expected = Describe(Sample.Load())
+        Using form As New Form
+            form.Controls.Add(New ZalnoLor.CommandViewControl With {.Dock = DockStyle.Fill})
+            form.Show()
+            Assert.Equal(expected, Describe(Sample.Load(queued:=True)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StatusManagerShowsEachCommandsMessage()
         Dim strip As New StatusStrip
         Dim mgr = CommandManager.GetInstance()
-        mgr.StatusManager = New ZalnoLor.Status.StatusManager(strip)
+        Dim status As New ZalnoLor.Status.StatusManager(strip)
+        Dim messages As New List(Of String)
+        AddHandler status.OnNewMessage, Sub(ByRef m As String) messages.Add(m)
+        mgr.StatusManager = status
         Try
             mgr.Execute(New ProbeCommand("Lade", New List(Of String)))
             mgr.Execute(New ProbeCommand("Speichere", New List(Of String)))
         Finally
             mgr.StatusManager = Nothing
         End Try
-        Assert.Equal({"Status:", "Lade"}, strip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray())
+        Assert.Equal({"Status:", "Speichere"}, strip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray())
+        Assert.Equal({"Lade", "Speichere"}, messages.ToArray())
         Call New ZalnoLor.Status.StatusManager(Nothing).showMessage("nichts")
     End Sub
 

@@ -42,9 +42,12 @@ Public Class HelperTests
 
     <Fact>
     Public Sub LoggerAndLogServicesWriteWhereTheirNamesSay()
-        ZalnoLor.Logger.Log("Eintrag " & Guid.NewGuid().ToString("N"))
-        Dim logFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log.txt")
-        Assert.Contains("INFO", ReadShared(logFile))
+        Dim id = Guid.NewGuid().ToString("N")
+        ZalnoLor.Logger.Log("Eintrag " & id)
+        ZalnoLor.Logger.Error("Fehler " & id, New InvalidOperationException("Ursache " & id))
+        Dim logged = ReadShared(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log.txt"))
+        Assert.Contains("INFO - Eintrag " & id, logged)
+        Assert.Contains("ERROR - Fehler " & id & System.Environment.NewLine & "System.InvalidOperationException: Ursache " & id, logged)
 
         Dim file = Path.GetTempFileName()
         Using service As New ZalnoLor.FileLogService(file)
@@ -66,7 +69,6 @@ Public Class HelperTests
         Call New ZalnoLor.WindowLogService(window).Log("ins Fenster")
         Assert.Equal({"ins Fenster"}, window.Lines.ToArray())
         Assert.Throws(Of Exception)(Function() New ZalnoLor.WindowLogService(Nothing))
-        Call New ZalnoLor.NoLogService().Log("nirgends")
     End Sub
 
     <Fact>

@@ -108,6 +108,10 @@ Public Class ProductTreeTests
 
     <Fact>
     Public Sub ShowErrorsListsFaultyComponentsAndShowAllRestoresTheTree()
+        ' A root whose part number differs from its instance name.
+        m_Root.ProductReference.PartNumber = "Getriebe"
+        m_Root.Update()
+        m_Tree.ProductComponent = m_Root
         m_Root.Item(1).StructureError = True
         m_Tree.CTRL_TB_SHOW_ERRORS.PerformClick()
         Assert.Equal({"Bracket"}, Texts(m_Tree.CTRL_TREE.Nodes))
@@ -118,7 +122,9 @@ Public Class ProductTreeTests
         Assert.Equal({"PartA"}, Texts(m_Tree.CTRL_TREE.Nodes))
 
         m_Tree.CTRL_TB_SHOW_ALL.PerformClick()
-        Assert.Equal({"Product1"}, Texts(m_Tree.CTRL_TREE.Nodes))
+        Assert.Equal({"Getriebe"}, Texts(m_Tree.CTRL_TREE.Nodes))
+        m_Tree.CTRL_TB_SHOW_ERRORS.PerformClick()
+        Assert.Equal({"PartA"}, Texts(m_Tree.CTRL_TREE.Nodes))
         CType(m_Root.Item(0), CatProduct).Item(0).StructureError = False
     End Sub
 

@@ -13,7 +13,7 @@ Imports ProductStructureTypeLib
 Public Module Sample
     Public Base As String
 
-    Public Function Load() As CatProduct
+    Public Function Load(Optional ByVal queued As Boolean = False) As CatProduct
         Dim app As New INFITF.Application()
         Dim open As New List(Of INFITF.Document)
         For Each d As INFITF.Document In app.Documents
@@ -45,7 +45,13 @@ Public Module Sample
         root.SaveAs(Base & "\root\Root.CATProduct")
 
         Dim catia = ZalnoLor.Environment.Catia.GetInstance()
-        ZalnoLor.Command.CommandManager.GetInstance().Execute(New ZalnoLor.Command.LoadProductCommand(catia))
+        Dim command As New ZalnoLor.Command.LoadProductCommand(catia)
+        If queued Then
+            ZalnoLor.Command.CommandManager.GetInstance().addCommand(command)
+            ZalnoLor.Command.CommandManager.GetInstance().executeJobs()
+        Else
+            ZalnoLor.Command.CommandManager.GetInstance().Execute(command)
+        End If
         Return catia.CatProduct
     End Function
 

@@ -70,6 +70,8 @@ Public Class SettingsTests
         Dim before = LanguageCollection.Preset
         Try
             ZalnoLor.EngXML.read(file)
+            ' The read lets go of the file, so it can be saved back.
+            xml.Save(file)
             Assert.True(LanguageCollection.Languages.ContainsKey("Englisch-Test"))
             Assert.True(LanguageCollection.Languages.ContainsKey("Francais-Test"))
 

@@ -491,8 +491,10 @@ Public Class ProductTree
         RaiseEvent OnUpdateClick()
     End Sub
     Private Sub ToolStripButton1_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_TB_SHOW_ALL.Click
-        ' Leaving error mode puts back the root saved by the last build; m_ErrorList is kept.
+        ' Leaving error mode puts back the root saved by the last build; the next Show errors
+        ' builds its list anew.
         m_bErrorMode = False
+        m_ErrorList = Nothing
         clearTreeView()
         CTRL_TREE.Nodes.Add(m_TempTreeNode)
     End Sub

@@ -150,15 +150,18 @@ Public Class StatusManager
 
   End Sub
   ''' <summary>
-  ''' Labels are only created while StatusLabel is unset; once it is set, later calls leave the
-  ''' strip unchanged.
+  ''' Labels are only created while StatusLabel is unset; later calls show their message in the
+  ''' message label.
   ''' </summary>
   Public Sub showMessage(ByRef message As String)
     If m_View Is Nothing Then Return
 
     If m_StatusLabel Is Nothing Then
       createStatusLabel(message)
+    Else
+      m_MessageLabel.Text = message
     End If
+    RaiseEvent OnNewMessage(message)
 
   End Sub
   ''' <summary>
