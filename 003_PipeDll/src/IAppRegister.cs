@@ -1,7 +1,7 @@
 using System;
 using System.IO.Pipes;
-using INFITF;
 using System.Runtime.InteropServices;
+using INFITF;
 
 namespace PipeDll
 {

@@ -49,6 +49,7 @@ namespace PipeDll
                 UCOMIRunningObjectTable lRot;
                 pBindCtx.GetRunningObjectTable(out lRot);
                 lRot.Revoke(m_dwRegister);
+                m_dwRegister = 0;
             }
         }
 
@@ -79,6 +80,7 @@ namespace PipeDll
         {
             if (m_dwRegister != 0)
             {
+                Revoke();
             }
         }
     }

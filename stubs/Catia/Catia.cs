@@ -271,8 +271,6 @@ namespace MECMOD
     {
         private readonly List<AxisSystem> m_List = new List<AxisSystem>();
 
-        public int Count { get { return m_List.Count; } }
-
         public AxisSystem Add()
         {
             AxisSystem a = new AxisSystem { Name = "Axis System." + (m_List.Count + 1) };

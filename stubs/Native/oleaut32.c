@@ -36,12 +36,3 @@ int rot_revoke(int cookie)
     }
     return (int)0x80070057;
 }
-
-/* Number of live registrations. */
-int rot_count(void)
-{
-    int n = 0;
-    for (int i = 0; i < MAX_REG; i++)
-        if (s_Cookies[i] != 0) n++;
-    return n;
-}

@@ -31,6 +31,9 @@ public class PipeDllTests
         reg.Register(catia);
         Assert.Same(catia, reg.getCatia());
         reg.Revoke();
+        // Once revoked, neither a second Revoke nor Dispose asks the table again.
+        reg.Revoke();
+        reg.Dispose();
     }
 
     [Fact]

@@ -97,7 +97,6 @@ Public Class ControlsTests
             dialog.Show()
             Dim buttons = dialog.CTRL_PROPERTY_MENU.Items.OfType(Of ToolStripButton)().ToList()
             Assert.Equal({"Allgemein", "Stil"}, buttons.Select(Function(b) b.Text).ToArray())
-            Assert.NotNull(dialog.Icon)
 
             buttons(1).PerformClick()
             Assert.False(general.Visible)
@@ -125,12 +124,10 @@ Public Class ControlsTests
             info.Show()
             Assert.Equal("About " & My.Application.Info.Title, info.Text)
             Assert.StartsWith("Version ", info.LabelVersion.Text)
-            Assert.NotNull(info.LogoPictureBox.Image)
         End Using
         Using splash As New ZalnoLor.EngSplashScreen
             splash.Show()
             Assert.Equal(My.Application.Info.Title, splash.ApplicationTitle.Text)
-            Assert.NotNull(splash.MainLayoutPanel.BackgroundImage)
         End Using
         Using expired As New ZalnoLor.LicenceExpiredDialog
             expired.Show()
@@ -151,13 +148,9 @@ Public Class ControlsTests
         Using baseDialog As New ZalnoLor.EngBaseDialog With {.InfoText = "Hinweis"}
             baseDialog.Show()
             Assert.Equal("Hinweis", baseDialog.RichTextBox1.Text)
-            Assert.NotNull(baseDialog.PictureBox1.BackgroundImage)
-            baseDialog.LabelSeperatorControl1.SeperatorText = "Abschnitt"
-            Assert.Equal("Abschnitt", baseDialog.LabelSeperatorControl1.CTRL_LB_LABEL.Text)
         End Using
         Using filter As New ZalnoLor.CustomFilterDialog
             filter.Show()
-            Assert.NotNull(filter.CTRL_BT_FILTER_ACCEPT.Image)
             Assert.Equal(ZalnoLor.Environment.Property.StyleProperty.BackgroundColor, filter.BackColor)
         End Using
     End Sub

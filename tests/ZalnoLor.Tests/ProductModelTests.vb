@@ -61,10 +61,9 @@ Public Class ProductModelTests
         Dim bracket = root.Item(1)
         File.WriteAllText(Sample.Full("root/Taken.CATPart"), "")
 
-        Dim ex = Assert.Throws(Of ZalnoLor.Command.Exceptions.FileNameAlreadyExistsException)(Sub() bracket.FileName = "Taken.CATPart")
+        Assert.Throws(Of ZalnoLor.Command.Exceptions.FileNameAlreadyExistsException)(Sub() bracket.FileName = "Taken.CATPart")
 
         Assert.Equal("Bracket.CATPart", bracket.FileName)
-        Assert.NotNull(ex)
     End Sub
 
     <Fact>

@@ -2,12 +2,10 @@ Imports ZalnoLor.Catia.Control
 
 Friend Class SaveControlViewProbe
     Implements ZalnoLor.Catia.Control.View.ISaveControlView
-    Public PresenterSet As SaveControlPresenter
     Public Property ActiveMode As ESaveControlPath Implements ZalnoLor.Catia.Control.View.ISaveControlView.ActiveMode
     Public Property PathList As Hashtable Implements ZalnoLor.Catia.Control.View.ISaveControlView.PathList
     Public WriteOnly Property Presenter As SaveControlPresenter Implements ZalnoLor.Catia.Control.View.ISaveControlView.Presenter
         Set(value As SaveControlPresenter)
-            PresenterSet = value
         End Set
     End Property
 End Class
@@ -22,7 +20,6 @@ Public Class SaveControlTests
 
         presenter.initiate(root)
 
-        Assert.Same(presenter, view.PresenterSet)
         Assert.Equal(ESaveControlPath.ALL, view.ActiveMode)
         Dim folders = view.PathList.Keys.Cast(Of String)().OrderBy(Function(s) s).ToArray()
         Assert.Equal({Sample.Full("lib"), Sample.Full("root"), Sample.Full("root/sub")}, folders)

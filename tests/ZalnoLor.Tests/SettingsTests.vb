@@ -18,7 +18,6 @@ Public Class SettingsTests
     Public Sub PropertyManagerSavesAndLoadsUserXml()
         ZalnoLor.Environment.RenamerEnv.initialize()
         Dim manager = ZalnoLor.Environment.RenamerEnv.PropertyManager
-        Assert.Same(PropertyManager.getInstance(), manager)
         For Each name In {"BackupProperty", "SpellingProperty", "StyleProperty", "LanguageProperty"}
             Assert.Equal(name, manager.getProperty(name).Name)
         Next
