@@ -72,6 +72,7 @@ namespace PipeDll
             // Without Manual start position the form ignores Location and picks its own place.
             f1.StartPosition = System.Windows.Forms.FormStartPosition.Manual;
             f1.ShowDialog();
+            f1.Dispose();
             // This is null if the dialog was closed without any selection.
             return f1.SelectedApp;
         }
