@@ -33,7 +33,8 @@ namespace DalriNo.Text
         /// </summary>
         public string Replace(string search, string replace)
         {
-            StringBuilder newReplace = new StringBuilder(replace);
+            // A literal $ is doubled so that Regex does not read it as a substitution.
+            StringBuilder newReplace = new StringBuilder(replace.Replace("$", "$$"));
             int counter = 1;
             int replaceLen = replace.Length;
 
