@@ -23,6 +23,12 @@ Public Class CommandViewControl
         AddHandler m_CmdManager.OnJobCompleted, AddressOf OnJobCompletedEvent
     End Sub
 
+    Private Sub CommandViewControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ' The shared CommandManager outlives this control.
+        RemoveHandler m_CmdManager.OnExecutingCommand, AddressOf OnCommandAddedEvent
+        RemoveHandler m_CmdManager.OnJobCompleted, AddressOf OnJobCompletedEvent
+    End Sub
+
     Private Delegate Sub addControlDelegate(ByRef control As ProgressCommandView)
     Private Delegate Sub removeAllDelegate()
 

@@ -119,7 +119,7 @@ Public Class EngXmlSerializer
                             End If
 							elementName = reader.Name
 						Case XmlNodeType.EndElement
-							If nodeName.Contains(reader.Name) Then
+							If reader.Depth = 1 Then
 								Continue For
 							End If
 						Case XmlNodeType.Text

@@ -76,11 +76,14 @@ Public Class ProgressBarControl
          Brushes.Black, ClientRectangle, m_StrFormat)
 
         g.Clip = lower
-        g.DrawString(m_ProgressText, m_StatusFont, _
-         New SolidBrush(ForeColor), ClientRectangle, m_StrFormat)
+        Using foreBrush As New SolidBrush(ForeColor)
+            g.DrawString(m_ProgressText, m_StatusFont, _
+             foreBrush, ClientRectangle, m_StrFormat)
+        End Using
 
         upper.Dispose()
         lower.Dispose()
+        g.Dispose()
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)

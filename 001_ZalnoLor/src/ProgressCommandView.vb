@@ -52,8 +52,9 @@ Public Class ProgressCommandView
     End Sub
 
     Private Sub onStarted(ByVal count As Integer)
-        ' Not marshalled, because it only stores the count and touches no control.
+        ' Not marshalled, because it only stores the count and the step and touches no control.
         m_Count = count
+        m_Step = 0
     End Sub
 
     Public Sub Finished() Implements ZalnoLor.Status.View.StatusViewInterface.Finished

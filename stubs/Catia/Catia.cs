@@ -14,13 +14,14 @@ namespace INFITF
     public class Application
     {
         private static readonly Documents s_Documents = new Documents();
+        private static bool s_RefreshDisplay = true;
 
         public Documents Documents { get { return s_Documents; } }
 
         public Document ActiveDocument { get { return s_Documents.Active; } }
 
-        /// <summary>False holds the display still while a macro changes documents.</summary>
-        public bool RefreshDisplay { get; set; } = true;
+        /// <summary>False holds the display still while a macro changes documents; the session's own state.</summary>
+        public bool RefreshDisplay { get { return s_RefreshDisplay; } set { s_RefreshDisplay = value; } }
     }
 
     public class Documents : IEnumerable
@@ -92,7 +93,15 @@ namespace INFITF
         {
             if (m_Path.Length == 0)
                 throw new COMException("The document " + Name + " was never saved; use SaveAs");
-            File.WriteAllText(FullName, GetType().Name + " " + Name);
+            try
+            {
+                File.WriteAllText(FullName, GetType().Name + " " + Name);
+            }
+            catch (IOException e)
+            {
+                // CATIA reports a file it cannot write as a COM error.
+                throw new COMException(e.Message);
+            }
             Saved = true;
         }
 

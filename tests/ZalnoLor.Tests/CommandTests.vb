@@ -199,6 +199,9 @@ Public Class CommandTests
         mgr.Redo()
         mgr.Redo()
         Assert.Equal(3, cmd.Executed)
+
+        Assert.Throws(Of Exception)(Sub() mgr.Execute(New ProbeCommand("f", New List(Of String)) With {.Fail = True}))
+        Assert.True(New INFITF.Application().RefreshDisplay)
     End Sub
 
     <Fact>
@@ -273,6 +276,7 @@ Public Class CommandTests
             mgr.Execute(New Command.UI.CollapseAllCommand(tree))
             Assert.True(n(0).IsExpanded)
             Assert.False(n(1).IsExpanded)
+            mgr.Execute(New Command.UI.CollapseAllCommand(New TreeView()))
         End Using
     End Sub
 End Class

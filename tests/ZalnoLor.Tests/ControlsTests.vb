@@ -50,7 +50,16 @@ Public Class ControlsTests
             Assert.Equal("Schritte", row.Message)
             Assert.Equal(37, row.CTRL_PB_PROGRESS.Value)
             Assert.Equal(0, view.CTRL_TBL_JOBS.Controls.Count)
+
+            row.Started(2)
+            row.ProgressStep()
+            row.ProgressStep()
+            Assert.Equal(100, row.CTRL_PB_PROGRESS.Value)
         End Using
+        Dim later As New ProbeCommand("danach", New List(Of String))
+        CommandManager.GetInstance().addCommand(later)
+        CommandManager.GetInstance().executeJobs()
+        Assert.Null(later.StatusView)
     End Sub
 
     Private Shared Function Describe(ByVal comp As ZalnoLor.Data.CatComp) As String

@@ -37,6 +37,20 @@ Public Class ProductModelTests
         Dim unsaved = Assert.IsType(Of CatBrokenPart)(CType(root.Item(0), CatProduct).Item(1))
         Assert.Equal("[BROKEN LINK]", unsaved.PartName)
         Assert.Equal("", unsaved.Directory)
+
+        ' A broken link has no file to rename.
+        gone.FileNameWithoutExtension = "Gone2"
+        unsaved.FileName = "Unsaved2.CATPart"
+        Assert.Equal("", gone.FileName)
+    End Sub
+
+    <Fact>
+    Public Sub LoadingAProductThatWasNeverSavedFails()
+        Sample.Load()
+        Call New INFITF.Application().Documents.Add("Product")
+        Dim catia = ZalnoLor.Environment.Catia.GetInstance()
+
+        Assert.ThrowsAny(Of Exception)(Sub() ZalnoLor.Command.CommandManager.GetInstance().Execute(New ZalnoLor.Command.LoadProductCommand(catia)))
     End Sub
 
     <Fact>
@@ -62,6 +76,7 @@ Public Class ProductModelTests
         File.WriteAllText(Sample.Full("root/Taken.CATPart"), "")
 
         Assert.Throws(Of ZalnoLor.Command.Exceptions.FileNameAlreadyExistsException)(Sub() bracket.FileName = "Taken.CATPart")
+        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() bracket.FileName = "missing\Lost.CATPart")
 
         Assert.Equal("Bracket.CATPart", bracket.FileName)
     End Sub
@@ -75,6 +90,7 @@ Public Class ProductModelTests
         bracket.SaveAs(target, "Moved.CATPart")
         Assert.True(File.Exists(Path.Combine(target, "Moved.CATPart")))
         Assert.Throws(Of ZalnoLor.Command.Exceptions.FileNameAlreadyExistsException)(Sub() bracket.SaveAs(target, "Moved.CATPart"))
+        Assert.Throws(Of Runtime.InteropServices.COMException)(Sub() bracket.SaveAs(Sample.Full("missing"), "Lost.CATPart"))
 
         bracket.ProductReference.PartNumber = "Bracket-100"
         Assert.Equal("Bracket", bracket.PartName)

@@ -125,6 +125,10 @@ Public Class ProductTreeTests
         Assert.Equal({"Getriebe"}, Texts(m_Tree.CTRL_TREE.Nodes))
         m_Tree.CTRL_TB_SHOW_ERRORS.PerformClick()
         Assert.Equal({"PartA"}, Texts(m_Tree.CTRL_TREE.Nodes))
+
+        m_Tree.ProductComponent = m_Root
+        m_Tree.UpdateView()
+        Assert.Equal({"PartA"}, Texts(m_Tree.CTRL_TREE.Nodes))
         CType(m_Root.Item(0), CatProduct).Item(0).StructureError = False
     End Sub
 

@@ -98,7 +98,8 @@ Public Class SettingsTests
     Public Sub XmlSerializerWritesAndReadsObjectsAndLists()
         Dim file = Path.Combine(TempDir(), "machine.xml")
         Dim writer As New ZalnoLor.EngXmlSerializer("Machines")
-        writer.write("First", New Machine With {.Name = "Fraese", .Count = 3, .Mode = EBACKUPMODE.DATETIME})
+        ' The subgroup's name holds each member's name, and an empty Name closes with an end element.
+        writer.write("NameCountMode", New Machine With {.Name = "", .Count = 3, .Mode = EBACKUPMODE.DATETIME})
         writer.write("Second", New Machine With {.Name = "Drehbank", .Count = 7, .Mode = EBACKUPMODE.ROOTNAME_DATETIME})
         writer.Save(file)
         Assert.Contains("<Mode>DATETIME</Mode>", IO.File.ReadAllText(file))
@@ -109,7 +110,7 @@ Public Class SettingsTests
 
         Dim list As New ArrayList From {New Machine, New Machine}
         Call New ZalnoLor.EngXmlSerializer("Machines").read(file, list)
-        Assert.Equal({"Fraese", "Drehbank"}, list.Cast(Of Machine)().Select(Function(m) m.Name).ToArray())
+        Assert.Equal({Nothing, "Drehbank"}, list.Cast(Of Machine)().Select(Function(m) m.Name).ToArray())
         Assert.Equal({3, 7}, list.Cast(Of Machine)().Select(Function(m) m.Count).ToArray())
         Assert.Equal(EBACKUPMODE.ROOTNAME_DATETIME, CType(list(1), Machine).Mode)
     End Sub

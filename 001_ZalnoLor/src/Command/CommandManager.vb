@@ -95,20 +95,27 @@ Namespace Command
 
             m_Catia.LockWindowUpdate()
 
-            If Not m_Status Is Nothing Then m_Status.showMessage(cmd.Message)
+            Try
 
-            'Ausführen
-            cmd.Execute()
+                If Not m_Status Is Nothing Then m_Status.showMessage(cmd.Message)
 
-            'Undo
-            If cmd.CanUndo = True Then
-                m_UndoList.Push(cmd)
-            End If
+                'Ausführen
+                cmd.Execute()
 
-            ' OnJobCompleted is raised for single commands as well as for queue runs.
-            RaiseEvent OnJobCompleted()
+                'Undo
+                If cmd.CanUndo = True Then
+                    m_UndoList.Push(cmd)
+                End If
 
-            m_Catia.UnlockWindowUpdate()
+                ' OnJobCompleted is raised for single commands as well as for queue runs.
+                RaiseEvent OnJobCompleted()
+
+            Finally
+
+                ' A command that throws still releases the window lock.
+                m_Catia.UnlockWindowUpdate()
+
+            End Try
 
         End Sub
 
@@ -121,7 +128,9 @@ Namespace Command
             ' Raised before the command is enqueued, so handlers see it not yet in the queue.
             RaiseEvent onAddedCommand(cmd)
 
-            m_JobList.Enqueue(cmd)
+            SyncLock m_JobList
+                m_JobList.Enqueue(cmd)
+            End SyncLock
 
         End Sub
 
@@ -136,29 +145,33 @@ Namespace Command
         End Sub
 
         ''' <summary>
-        ''' Starts a worker only when none is alive. A running worker also takes commands queued
-        ''' meanwhile, since it dequeues until the queue is empty. Its events and message boxes come
-        ''' from that worker thread.
+        ''' Starts a worker only when none is running. A running worker also takes commands queued
+        ''' meanwhile, since it dequeues until the queue is empty; a worker that finds the queue
+        ''' empty clears m_Thread under the queue's lock before it leaves. Its events and message
+        ''' boxes come from that worker thread.
         ''' </summary>
         Public Sub executeJobsThread()
 
             'Warteschlange wird mit Thread bearbeitet
+            SyncLock m_JobList
 
-            If m_Thread Is Nothing Then
-
-                m_Thread = New Thread(AddressOf Me.executeJobList)
-                m_Thread.Start()
-
-            Else
-
-                If m_Thread.IsAlive = False Then
+                If m_Thread Is Nothing Then
 
                     m_Thread = New Thread(AddressOf Me.executeJobList)
                     m_Thread.Start()
 
+                Else
+
+                    If m_Thread.IsAlive = False Then
+
+                        m_Thread = New Thread(AddressOf Me.executeJobList)
+                        m_Thread.Start()
+
+                    End If
+
                 End If
 
-            End If
+            End SyncLock
 
         End Sub
 
@@ -166,13 +179,18 @@ Namespace Command
 
             m_Catia.LockWindowUpdate()
 
-            ' An empty queue returns without raising OnJobCompleted.
-            If m_JobList.Count = 0 Then
-                m_Catia.UnlockWindowUpdate()
-                Return
-            End If
+            Dim cmd As Command
 
-            Dim cmd As Command = m_JobList.Dequeue
+            ' An empty queue returns without raising OnJobCompleted.
+            SyncLock m_JobList
+                If m_JobList.Count = 0 Then
+                    If m_Thread Is Thread.CurrentThread Then m_Thread = Nothing
+                    m_Catia.UnlockWindowUpdate()
+                    Return
+                End If
+
+                cmd = m_JobList.Dequeue
+            End SyncLock
 
             While Not cmd Is Nothing
 
@@ -196,15 +214,18 @@ Namespace Command
 
                 End Try
 
-                If m_JobList.Count = 0 Then
+                SyncLock m_JobList
+                    If m_JobList.Count = 0 Then
 
-                    cmd = Nothing
+                        cmd = Nothing
+                        If m_Thread Is Thread.CurrentThread Then m_Thread = Nothing
 
-                Else
+                    Else
 
-                    cmd = m_JobList.Dequeue
+                        cmd = m_JobList.Dequeue
 
-                End If
+                    End If
+                End SyncLock
 
             End While
 

@@ -53,13 +53,14 @@ Namespace Command
             ' subproduct.
             If Not m_StatusView Is Nothing Then m_StatusView.Started(0)
 
-            ' A failure building the root is swallowed. m_Product then keeps its earlier value,
-            ' Nothing on the first run, and that value is stored.
+            ' A failure building the root is passed on, and nothing is stored.
             Try
 
                 m_Product = Me.CreateRootProduct(activeProduct)
 
             Catch ex As Exception
+
+                Throw
 
             End Try
 
@@ -82,14 +83,15 @@ Namespace Command
 
             Dim l_Product As ProductStructureTypeLib.Product
             For Each l_Product In pr.Products()
-                ' At root level a child that throws is dropped, while deeper down it becomes a
-                ' CatBrokenPart.
+                ' A child that throws becomes a CatBrokenPart, as it does deeper down.
                 Try
 
                     Dim comp As CatComp = Me.CreateCatComp(l_Product, rootProduct)
                     If Not comp Is Nothing Then rootProduct.Add(comp)
 
                 Catch ex As Exception
+
+                    rootProduct.Add(New CatBrokenPart(l_Product))
 
                 End Try
             Next

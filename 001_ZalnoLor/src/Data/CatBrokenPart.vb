@@ -12,6 +12,7 @@ Public Class CatBrokenPart
     Protected Overrides Sub initialize(ByRef product As ProductStructureTypeLib.Product,
                                          ByRef doc As INFITF.Document)
         m_PartName = "[BROKEN LINK]"
+        m_SaveAble = False
         m_InstanceName = product.Name
         m_ProductRef = product
     End Sub

@@ -226,6 +226,8 @@ Public MustInherit Class CatComp
             Return name
         End Get
         Set(value As String)
+            ' Without a file, as for broken links, there is nothing to rename.
+            If m_File Is Nothing Then Return
             ' Keeps the current extension: setting Bracket2 saves as Bracket2.CATPart.
             SaveAs(value + m_File.Extension)
         End Set
@@ -345,7 +347,7 @@ Public MustInherit Class CatComp
     Public Overridable Sub Save()
         ' Skips documents without pending changes and those marked unsaveable, such as parts
         ' sharing the parent's file.
-        If Document.Saved = False And m_SaveAble Then Document.Save()
+        If m_SaveAble AndAlso Document.Saved = False Then Document.Save()
     End Sub
 
     ''' <summary>
@@ -363,7 +365,7 @@ Public MustInherit Class CatComp
         newFileName = newFileName.Replace("ö", "oe")
         newFileName = newFileName.Replace("ü", "ue")
         Try
-            If m_File.Attributes <> FileAttributes.ReadOnly Then
+            If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
                 ' The same name only saves in place.
                 If newFileName.Equals(FileName) Then
                     Save()
@@ -392,6 +394,8 @@ Public MustInherit Class CatComp
                 End If
             End If
         Catch ex As System.Runtime.InteropServices.COMException
+            ' A save CATIA refused is passed on, so the rename is not taken as done.
+            Throw
         End Try
     End Sub
 
@@ -408,7 +412,7 @@ Public MustInherit Class CatComp
         ' Update runs.
         If Not m_SaveAble Then Return
         Try
-            If m_File.Attributes <> FileAttributes.ReadOnly Then
+            If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
                 If IO.File.Exists(dir & "\" & name) Then
                     Save()
                     Throw New Command.Exceptions.FileNameAlreadyExistsException(FileName, name)
@@ -418,6 +422,7 @@ Public MustInherit Class CatComp
                 End If
             End If
         Catch ex As System.Runtime.InteropServices.COMException
+            Throw
         End Try
     End Sub
 

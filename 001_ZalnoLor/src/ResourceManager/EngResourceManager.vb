@@ -14,7 +14,7 @@ Public Class EngResourceManager
   Private Sub exportFile(ByRef path As String, ByRef name As String, ByRef assemblyName As String)
 
     ' An existing file is never overwritten.
-    If My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CurrentDirectory + "\" + path + name) = True Then
+    If My.Computer.FileSystem.FileExists(My.Computer.FileSystem.CurrentDirectory + "\" + path + "\" + name) = True Then
       Return
     End If
     Dim assembly As System.Reflection.Assembly
@@ -50,8 +50,8 @@ Public Class EngResourceManager
     Finally
       If filer IsNot Nothing Then
         filer.Close()
-        reader.Close()
       End If
+      reader.Close()
     End Try
   End Sub
 

@@ -57,6 +57,8 @@ Public Class ProductTree
             Dim pNode As TreeNode = initializeProductTree(value)
             pNode.Expand()
             m_Products = value
+            ' The tree now holds the new product, so error mode builds its list anew.
+            m_ErrorList = Nothing
             BeginUpdateThreadSafe()
             addNode(CTRL_TREE.Nodes, pNode)
             EndUpdateThreadSafe()
@@ -305,9 +307,14 @@ Public Class ProductTree
         ElseIf Tag = 2 Then
             m_Filter = New FileNameFilter
         ElseIf Tag = 3 Then
-            ' Cancelling the dialog returns Nothing and the current filter stays in use.
+            ' Cancelling the dialog returns Nothing: the current filter stays in use and the
+            ' click's own check toggle is undone.
             filter = customFilter(m_Filter)
-            If filter IsNot Nothing Then m_Filter = filter
+            If filter Is Nothing Then
+                sender.Checked = Not sender.Checked
+                Return
+            End If
+            m_Filter = filter
         End If
         ' A new filter instance does not carry the style filter, so it is attached again on each
         ' switch.
@@ -316,44 +323,45 @@ Public Class ProductTree
         updateProductTree()
     End Sub
     Private Function customFilter(ByRef filter As UI.Filter.ProductFilter) As Filter.ProductFilter
-        Dim dialog As New CustomFilterDialog
-        Dim point As Point = CTRL_TS.Location
-        point.Y = 50
+        Using dialog As New CustomFilterDialog
+            Dim point As Point = CTRL_TS.Location
+            point.Y = 50
 
-        point = Cursor.Position
-        dialog.Location = point
-        ' Preset the check boxes from the current custom filter so the user edits the existing
-        ' combination.
-        If TypeOf filter Is Filter.ExtendedFilter Then
-            Dim extendedFilter As Filter.ExtendedFilter = CType(filter, Filter.ExtendedFilter)
-            For Each u As UI.Filter.ProductFilter In extendedFilter.Filters
-                If TypeOf u Is Filter.PartNameFilter Then dialog.PartNumber = True
-                If TypeOf u Is Filter.InstanceNameFilter Then dialog.Instancename = True
-                If TypeOf u Is Filter.FileNameFilter Then dialog.Filename = True
-                If TypeOf u Is Filter.NomenClatureFilter Then dialog.Nomenclature = True
-                If TypeOf u Is Filter.DescriptionFilter Then dialog.Description = True
-                If TypeOf u Is Filter.RevisionFilter Then dialog.Revision = True
-                If TypeOf u Is Filter.LengthFilter Then dialog.PartNumberLength = True
-                If TypeOf u Is Filter.DefinitionFilter Then dialog.Definition = True
-            Next
-        End If
+            point = Cursor.Position
+            dialog.Location = point
+            ' Preset the check boxes from the current custom filter so the user edits the existing
+            ' combination.
+            If TypeOf filter Is Filter.ExtendedFilter Then
+                Dim extendedFilter As Filter.ExtendedFilter = CType(filter, Filter.ExtendedFilter)
+                For Each u As UI.Filter.ProductFilter In extendedFilter.Filters
+                    If TypeOf u Is Filter.PartNameFilter Then dialog.PartNumber = True
+                    If TypeOf u Is Filter.InstanceNameFilter Then dialog.Instancename = True
+                    If TypeOf u Is Filter.FileNameFilter Then dialog.Filename = True
+                    If TypeOf u Is Filter.NomenClatureFilter Then dialog.Nomenclature = True
+                    If TypeOf u Is Filter.DescriptionFilter Then dialog.Description = True
+                    If TypeOf u Is Filter.RevisionFilter Then dialog.Revision = True
+                    If TypeOf u Is Filter.LengthFilter Then dialog.PartNumberLength = True
+                    If TypeOf u Is Filter.DefinitionFilter Then dialog.Definition = True
+                Next
+            End If
 
-        If dialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            ' Sub-filters are added in this fixed order whatever the user ticked first; with no
-            ' box ticked an empty ExtendedFilter is returned.
-            Dim filters As New Filter.ExtendedFilter
-            If dialog.PartNumberLength Then filters.add(New Filter.LengthFilter)
-            If dialog.PartNumber Then filters.add(New Filter.PartNameFilter)
-            If dialog.Instancename Then filters.add(New Filter.InstanceNameFilter)
-            If dialog.Filename Then filters.add(New Filter.FileNameFilter)
-            If dialog.Nomenclature Then filters.add(New Filter.NomenClatureFilter)
-            If dialog.Description Then filters.add(New Filter.DescriptionFilter)
-            If dialog.Revision Then filters.add(New Filter.RevisionFilter)
-            If dialog.Definition Then filters.add(New Filter.DefinitionFilter)
-            Return filters
-        Else
-            Return Nothing
-        End If
+            If dialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                ' Sub-filters are added in this fixed order whatever the user ticked first; with no
+                ' box ticked an empty ExtendedFilter is returned.
+                Dim filters As New Filter.ExtendedFilter
+                If dialog.PartNumberLength Then filters.add(New Filter.LengthFilter)
+                If dialog.PartNumber Then filters.add(New Filter.PartNameFilter)
+                If dialog.Instancename Then filters.add(New Filter.InstanceNameFilter)
+                If dialog.Filename Then filters.add(New Filter.FileNameFilter)
+                If dialog.Nomenclature Then filters.add(New Filter.NomenClatureFilter)
+                If dialog.Description Then filters.add(New Filter.DescriptionFilter)
+                If dialog.Revision Then filters.add(New Filter.RevisionFilter)
+                If dialog.Definition Then filters.add(New Filter.DefinitionFilter)
+                Return filters
+            Else
+                Return Nothing
+            End If
+        End Using
 
     End Function
 

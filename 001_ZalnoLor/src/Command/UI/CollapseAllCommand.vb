@@ -109,8 +109,7 @@ Public Class CollapseAllCommand
         m_View.BeginUpdate()
         ' Collapses everything, then reopens the first root so its direct children stay visible.
         m_View.CollapseAll()
-        ' Needs at least one root node.
-        m_View.Nodes(0).Expand()
+        If m_View.Nodes.Count > 0 Then m_View.Nodes(0).Expand()
         m_View.TopNode = TopNode
 
         m_View.EndUpdate()
