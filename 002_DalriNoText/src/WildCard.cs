@@ -36,7 +36,6 @@ namespace DalriNo.Text
             // A literal $ is doubled so that Regex does not read it as a substitution.
             StringBuilder newReplace = new StringBuilder(replace.Replace("$", "$$"));
             int counter = 1;
-            int replaceLen = replace.Length;
 
             // Swap the replacement strings
             for (int i = 0; i < newReplace.Length; i++)
@@ -46,18 +45,14 @@ namespace DalriNo.Text
                 if (newReplace[i] == '?' || newReplace[i] == '*')
                 {
                     newReplace.Remove(i, 1);
-                    newReplace.Insert(i, string.Format("{0}{1}{2}", "${", counter++, "}"));
-                    replaceLen += 2;
+                    newReplace.Insert(i, "${" + counter++ + "}");
                     // Skips past the inserted group reference. It holds no ? or *, so it is never
                     // rewritten.
                     i += 2;
                 }
             }
 
-            string s = newReplace.ToString();
-            string replaced = base.Replace(search, s);
-
-            return replaced;
+            return base.Replace(search, newReplace.ToString());
         }
     }
 }
