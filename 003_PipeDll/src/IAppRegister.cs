@@ -1,5 +1,4 @@
 using System;
-using System.IO.Pipes;
 using System.Runtime.InteropServices;
 using INFITF;
 
