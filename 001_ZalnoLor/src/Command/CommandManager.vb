@@ -3,8 +3,6 @@ Imports ZalnoLor.Status
 Imports ZalnoLor.Report
 Imports ZalnoLor.Catia.Control
 Imports ZalnoLor.Catia.Control.View
-Imports ZalnoLor.Catia.Control.Catia
-Imports ZalnoLor.Catia.Model
 Imports ZalnoLor.Environment
 
 
