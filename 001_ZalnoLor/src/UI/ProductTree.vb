@@ -212,7 +212,7 @@ Public Class ProductTree
     End Sub
 
 
-    Private Delegate Sub ChangeNodeTextDelegate(ByRef node As TreeNode, ByRef text As CatComp)
+    Private Delegate Sub ChangeNodeTextDelegate(ByRef node As TreeNode, ByRef catproduct As CatComp)
 
     Private Sub changeNodeText(ByRef node As TreeNode, ByRef catproduct As CatComp)
         If CTRL_TREE.InvokeRequired Then
@@ -236,7 +236,7 @@ Public Class ProductTree
     ''' <summary>
     ''' Clicking the face repeats the level of the item stored in Tag.
     ''' </summary>
-    Private Sub ToolStripSplitButton1_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CTRL_EXPAND.ButtonClick
+    Private Sub CTRL_EXPAND_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CTRL_EXPAND.ButtonClick
         Dim item As ToolStripMenuItem = sender.Tag
         Dim level As Object = item.Tag
         ' The Tags are the strings "0" to "2" from the designer; the late-bound comparison with an
@@ -324,11 +324,7 @@ Public Class ProductTree
     End Sub
     Private Function customFilter(ByRef filter As UI.Filter.ProductFilter) As Filter.ProductFilter
         Using dialog As New CustomFilterDialog
-            Dim point As Point = CTRL_TS.Location
-            point.Y = 50
-
-            point = Cursor.Position
-            dialog.Location = point
+            dialog.Location = Cursor.Position
             ' Preset the check boxes from the current custom filter so the user edits the existing
             ' combination.
             If TypeOf filter Is Filter.ExtendedFilter Then
@@ -436,11 +432,9 @@ Public Class ProductTree
                 ' Every visited node's Selected is overwritten, so earlier selections are cleared.
                 ' Both tests are case-sensitive; in partial mode "AB" matches "XAB1", and an empty
                 ' name matches every node.
-                Dim b As Boolean = comp.PartName.Equals(name)
-                comp.Selected = b
+                comp.Selected = comp.PartName.Equals(name)
             Else
-                Dim b As Boolean = comp.PartName.Contains(name)
-                comp.Selected = b
+                comp.Selected = comp.PartName.Contains(name)
             End If
 
             changeNodeText(u, u.Tag)
@@ -467,7 +461,7 @@ Public Class ProductTree
     End Sub
     Private Sub EndUpdateThreadSafe()
         If CTRL_TREE.InvokeRequired Then
-            CTRL_TREE.Invoke(New BeginUpdateDelegate(AddressOf EndUpdateThreadSafe))
+            CTRL_TREE.Invoke(New EndUpdateDelegate(AddressOf EndUpdateThreadSafe))
         Else
             CTRL_TREE.EndUpdate()
         End If
@@ -487,7 +481,7 @@ Public Class ProductTree
             RaiseEvent OnSelectedItemChanged(selectedItem.PartName)
         End If
     End Sub
-    Private Sub test(ByVal sender As Object, _
+    Private Sub CTRL_TREE_NodeMouseClick(ByVal sender As Object, _
      ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles CTRL_TREE.NodeMouseClick
         If e.Node.IsSelected Then
             ' AfterSelect does not fire when the already selected node is clicked, so the
@@ -498,7 +492,7 @@ Public Class ProductTree
     Private Sub CTRL_BT_UPDATE_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_BT_UPDATE.Click
         RaiseEvent OnUpdateClick()
     End Sub
-    Private Sub ToolStripButton1_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_TB_SHOW_ALL.Click
+    Private Sub CTRL_TB_SHOW_ALL_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_TB_SHOW_ALL.Click
         ' Leaving error mode puts back the root saved by the last build; the next Show errors
         ' builds its list anew.
         m_bErrorMode = False
@@ -507,7 +501,7 @@ Public Class ProductTree
         CTRL_TREE.Nodes.Add(m_TempTreeNode)
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_TB_SHOW_ERRORS.Click
+    Private Sub CTRL_TB_SHOW_ERRORS_Click(sender As System.Object, e As System.EventArgs) Handles CTRL_TB_SHOW_ERRORS.Click
         m_bErrorMode = True
         ShowStructureError()
     End Sub
@@ -532,9 +526,7 @@ Public Class ProductTree
         Else
             For Each u As CatComp In CatComp.Products
                 If u.StructureError Then
-                    If CTRL_TREE.Nodes.ContainsKey(u.InstanceName) Then
-                        Dim item As TreeNode = CTRL_TREE.Nodes(u.InstanceName)
-                    Else
+                    If Not CTRL_TREE.Nodes.ContainsKey(u.InstanceName) Then
                         Dim item As New TreeNode
                         item.Name = u.InstanceName
                         item.Tag = u
@@ -543,7 +535,7 @@ Public Class ProductTree
                     End If
                 Else
                     If CTRL_TREE.Nodes.ContainsKey(u.InstanceName) Then
-                        InvokeDelegate(u.InstanceName)
+                        removeNode(u.InstanceName)
                     End If
                 End If
             Next
@@ -552,9 +544,9 @@ Public Class ProductTree
         updateProductTree()
     End Sub
     Private Delegate Sub RemoveNodeDelegate(ByVal key As String)
-    Private Sub InvokeDelegate(key As String)
+    Private Sub removeNode(key As String)
         If Me.InvokeRequired Then
-            Me.Invoke(New RemoveNodeDelegate(AddressOf InvokeDelegate), key)
+            Me.Invoke(New RemoveNodeDelegate(AddressOf removeNode), key)
         Else
             ' Removes only a top-level node, the first one with that key.
             CTRL_TREE.Nodes.RemoveByKey(key)
