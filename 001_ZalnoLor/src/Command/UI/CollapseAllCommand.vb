@@ -19,7 +19,7 @@ Public Class CollapseLevel1Command
         Dim TopNode As TreeNode = m_View.TopNode
 
         m_View.BeginUpdate()
-        expandLevel(m_View.Nodes)
+        collapseLevel(m_View.Nodes)
         ' Restoring TopNode keeps the scroll position from before the collapse.
         m_View.TopNode = TopNode
 
@@ -28,7 +28,7 @@ Public Class CollapseLevel1Command
 
     End Sub
 
-    Private Sub expandLevel(ByRef nodes As TreeNodeCollection)
+    Private Sub collapseLevel(ByRef nodes As TreeNodeCollection)
         For Each node As TreeNode In nodes
 
             If node.Level = 2 Then
@@ -36,7 +36,7 @@ Public Class CollapseLevel1Command
             End If
 
             If node.Nodes.Count > 0 Then
-                expandLevel(node.Nodes)
+                collapseLevel(node.Nodes)
             End If
         Next
     End Sub
@@ -65,7 +65,7 @@ Public Class CollapseLevel2Command
         Dim TopNode As TreeNode = m_View.TopNode
 
         m_View.BeginUpdate()
-        expandLevel(m_View.Nodes)
+        collapseLevel(m_View.Nodes)
         m_View.TopNode = TopNode
 
         m_View.EndUpdate()
@@ -73,7 +73,7 @@ Public Class CollapseLevel2Command
 
     End Sub
 
-    Private Sub expandLevel(ByRef nodes As TreeNodeCollection)
+    Private Sub collapseLevel(ByRef nodes As TreeNodeCollection)
         For Each node As TreeNode In nodes
 
             If node.Level = 3 Then
@@ -81,7 +81,7 @@ Public Class CollapseLevel2Command
             End If
 
             If node.Nodes.Count > 0 Then
-                expandLevel(node.Nodes)
+                collapseLevel(node.Nodes)
             End If
         Next
     End Sub

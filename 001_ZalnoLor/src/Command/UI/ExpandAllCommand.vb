@@ -23,14 +23,14 @@ Namespace Command.UI
         Public Overrides Sub Execute()
 
             ' The top visible node is restored afterwards so the scroll position does not jump.
-            Dim selectedNode As TreeNode = m_View.TopNode
+            Dim topNode As TreeNode = m_View.TopNode
 
             ' Redraw is held back until all nodes are expanded.
             m_View.BeginUpdate()
 
             expandLevel(m_View.Nodes)
 
-            m_View.TopNode = selectedNode
+            m_View.TopNode = topNode
 
             m_View.EndUpdate()
 
@@ -79,13 +79,13 @@ Namespace Command.UI
 
         Public Overrides Sub Execute()
 
-            Dim selectedNode As TreeNode = m_View.TopNode
+            Dim topNode As TreeNode = m_View.TopNode
 
             m_View.BeginUpdate()
 
             expandLevel(m_View.Nodes)
 
-            m_View.TopNode = selectedNode
+            m_View.TopNode = topNode
 
             m_View.EndUpdate()
 
@@ -135,13 +135,13 @@ Namespace Command.UI
 
         Public Overrides Sub Execute()
 
-            Dim selectedNode As TreeNode = m_View.TopNode
+            Dim topNode As TreeNode = m_View.TopNode
 
             m_View.BeginUpdate()
 
             m_View.ExpandAll()
 
-            m_View.TopNode = selectedNode
+            m_View.TopNode = topNode
 
             m_View.EndUpdate()
 
