@@ -19,20 +19,20 @@ Public Class CommandViewControl
 
     Private Sub init()
         m_CmdManager = CommandManager.GetInstance()
-        AddHandler m_CmdManager.OnExecutingCommand, AddressOf OnCommandAddedEvent
+        AddHandler m_CmdManager.OnExecutingCommand, AddressOf OnExecutingCommandEvent
         AddHandler m_CmdManager.OnJobCompleted, AddressOf OnJobCompletedEvent
     End Sub
 
     Private Sub CommandViewControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ' The shared CommandManager outlives this control.
-        RemoveHandler m_CmdManager.OnExecutingCommand, AddressOf OnCommandAddedEvent
+        RemoveHandler m_CmdManager.OnExecutingCommand, AddressOf OnExecutingCommandEvent
         RemoveHandler m_CmdManager.OnJobCompleted, AddressOf OnJobCompletedEvent
     End Sub
 
     Private Delegate Sub addControlDelegate(ByRef control As ProgressCommandView)
     Private Delegate Sub removeAllDelegate()
 
-    Private Sub OnCommandAddedEvent(ByRef cmd As Command.Command)
+    Private Sub OnExecutingCommandEvent(ByRef cmd As Command.Command)
         ' Commands with Show off get no row and no StatusView.
         If Not cmd.Show Then
             Return

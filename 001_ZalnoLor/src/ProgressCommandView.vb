@@ -8,7 +8,7 @@ Public Class ProgressCommandView
     Implements ZalnoLor.Status.View.StatusViewInterface
 
     Private Delegate Sub onStartedDelegate(ByVal count As Integer)
-    Private Delegate Sub perfomStepDelegate()
+    Private Delegate Sub performStepDelegate()
     Private Delegate Sub setMessageDelegate(ByVal msg As String)
     Private m_Count As Integer = 0
     Private m_Step As Integer = 0
@@ -23,7 +23,7 @@ Public Class ProgressCommandView
 
     Private Sub doNextStep()
         If Me.InvokeRequired Then
-            Me.Invoke(New perfomStepDelegate(AddressOf doNextStep))
+            Me.Invoke(New performStepDelegate(AddressOf doNextStep))
         Else
             m_Step += 1
             ' Started with 0 means the size is not known: the steps are taken without a percentage.
