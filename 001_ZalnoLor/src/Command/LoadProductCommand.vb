@@ -54,15 +54,7 @@ Namespace Command
             If Not m_StatusView Is Nothing Then m_StatusView.Started(0)
 
             ' A failure building the root is passed on, and nothing is stored.
-            Try
-
-                m_Product = Me.CreateRootProduct(activeProduct)
-
-            Catch ex As Exception
-
-                Throw
-
-            End Try
+            m_Product = Me.CreateRootProduct(activeProduct)
 
             If Not m_StatusView Is Nothing Then m_StatusView.Finished()
 

@@ -364,39 +364,34 @@ Public MustInherit Class CatComp
         newFileName = newFileName.Replace("ä", "ae")
         newFileName = newFileName.Replace("ö", "oe")
         newFileName = newFileName.Replace("ü", "ue")
-        Try
-            If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
-                ' The same name only saves in place.
-                If newFileName.Equals(FileName) Then
-                    Save()
+        If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
+            ' The same name only saves in place.
+            If newFileName.Equals(FileName) Then
+                Save()
+            Else
+                Dim dirpath As String
+                If TypeOf m_CatDirectory Is Catia.CatDLNameDirectory Then
+                    dirpath = "CATDLN://" & CType(m_CatDirectory, Catia.CatDLNameDirectory).DLName & "/"
+
                 Else
-                    Dim dirpath As String
-                    If TypeOf m_CatDirectory Is Catia.CatDLNameDirectory Then
-                        dirpath = "CATDLN://" & CType(m_CatDirectory, Catia.CatDLNameDirectory).DLName & "/"
-
-                    Else
-                        dirpath = Directory & "\"
-                    End If
+                    dirpath = Directory & "\"
+                End If
 
 
-                    ' Existence is checked in the directory's file-system path. Pending changes
-                    ' are saved under the old name before the exception is thrown.
-                    If System.IO.File.Exists(m_CatDirectory.Path & "\" & newFileName) Then
-                        Save()
-                        Throw New Command.Exceptions.FileNameAlreadyExistsException(FileName, newFileName)
-                    Else
-                        Document.SaveAs(dirpath & newFileName)
-                        Save()
-                        ' Refreshed from the document name so FileName reports the newly saved
-                        ' file.
-                        m_File = New FileInfo(m_CatDirectory.Path & "\" & m_Document.Name)
-                    End If
+                ' Existence is checked in the directory's file-system path. Pending changes
+                ' are saved under the old name before the exception is thrown.
+                If System.IO.File.Exists(m_CatDirectory.Path & "\" & newFileName) Then
+                    Save()
+                    Throw New Command.Exceptions.FileNameAlreadyExistsException(FileName, newFileName)
+                Else
+                    Document.SaveAs(dirpath & newFileName)
+                    Save()
+                    ' Refreshed from the document name so FileName reports the newly saved
+                    ' file.
+                    m_File = New FileInfo(m_CatDirectory.Path & "\" & m_Document.Name)
                 End If
             End If
-        Catch ex As System.Runtime.InteropServices.COMException
-            ' A save CATIA refused is passed on, so the rename is not taken as done.
-            Throw
-        End Try
+        End If
     End Sub
 
 
@@ -411,19 +406,15 @@ Public MustInherit Class CatComp
         ' Uses dir as given and does not refresh m_File, so FileName keeps the old name until
         ' Update runs.
         If Not m_SaveAble Then Return
-        Try
-            If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
-                If IO.File.Exists(dir & "\" & name) Then
-                    Save()
-                    Throw New Command.Exceptions.FileNameAlreadyExistsException(FileName, name)
-                Else
-                    Document.SaveAs(dir & "\" & name)
-                    Document.Save()
-                End If
+        If (m_File.Attributes And FileAttributes.ReadOnly) = 0 Then
+            If IO.File.Exists(dir & "\" & name) Then
+                Save()
+                Throw New Command.Exceptions.FileNameAlreadyExistsException(FileName, name)
+            Else
+                Document.SaveAs(dir & "\" & name)
+                Document.Save()
             End If
-        Catch ex As System.Runtime.InteropServices.COMException
-            Throw
-        End Try
+        End If
     End Sub
 
     ''' <summary>
