@@ -32,7 +32,6 @@ Public Class EngXML
 	
 	Public Sub addElementName(element As String)
 		m_Elements.Add(m_Root.CreateElement(element))
-		Dim test As XmlElement = m_Root.CreateElement("test")
 	End Sub
 	
 	Public Sub write(ByVal subGroup As String, ByRef data As ArrayList)

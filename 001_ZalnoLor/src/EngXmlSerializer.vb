@@ -81,8 +81,7 @@ Public Class EngXmlSerializer
                         value = reader.ReadContentAsObject()
 
                         If getElementType(elementName).IsEnum Then                            
-                            Dim tmp As Object = getElementType(elementName)
-                            value = [Enum].Parse(tmp, value)
+                            value = [Enum].Parse(getElementType(elementName), value)
                         Else
                             value = Convert.ChangeType(value, getElementType(elementName))
                         End If 
@@ -102,7 +101,6 @@ Public Class EngXmlSerializer
 	''' </summary>
 	Public Function read(ByVal file As String, ByRef list As ArrayList)
 		Dim reader As XmlReader = XmlReader.Create(file)
-		Dim nodeName As String = ""
 		For Each obj As Object In list
 			m_DataStruct = obj.GetType
 			analyseStruct()
@@ -112,11 +110,6 @@ Public Class EngXmlSerializer
 				Do While reader.Read()
 					Select Case reader.NodeType
 						Case XmlNodeType.Element
-                            ' Depth 1 is a direct child of the root, which is the subgroup level
-                            ' that write produces.
-                            If reader.Depth = 1 Then
-                                nodeName = reader.Name
-                            End If
 							elementName = reader.Name
 						Case XmlNodeType.EndElement
 							If reader.Depth = 1 Then
@@ -126,8 +119,7 @@ Public Class EngXmlSerializer
                             value = reader.ReadContentAsObject()
                             
                             If getElementType(elementName).IsEnum Then
-                            	Dim tmp As Object = getElementType(elementName)
-                            	value = [Enum].Parse(tmp, value)
+                            	value = [Enum].Parse(getElementType(elementName), value)
                         	Else
                             	value = Convert.ChangeType(value, getElementType(elementName))
                         	End If 
@@ -144,8 +136,7 @@ Public Class EngXmlSerializer
 	''' Returns Nothing for a name that is not a listed member.
 	''' </summary>
 	Private Function getElementType(ByVal name As String) As Type
-		Dim datatype As Type = m_FieldList.Item(name)
-		Return datatype
+		Return m_FieldList.Item(name)
 	End Function
 	
 	Private Shared Sub readElement( ByRef xml As XmlReader )

@@ -25,7 +25,6 @@ Public Module Win32
       ' A fresh 256-character buffer per window; longer titles come back cut short.
       child_title = New StringBuilder(256)
       Win32.GetWindowText(Ptr, child_title, child_title.Capacity)
-      Dim wnd_title As String = child_title.ToString
       ' Exact, case-sensitive match, and the first matching window wins.
       If child_title.ToString.Equals(name) Then
         ' A matching but disabled window returns Zero, just like no match, and the search stops
@@ -51,7 +50,6 @@ Public Module Win32
     For Each Ptr As IntPtr In child_handles
       child_title = New StringBuilder(256)
       Win32.GetWindowText(Ptr, child_title, child_title.Capacity)
-      Dim wnd_title As String = child_title.ToString
       If child_title.ToString.Equals(name) Then
         Return Ptr
       End If

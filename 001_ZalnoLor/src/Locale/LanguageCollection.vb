@@ -23,11 +23,11 @@ Public Module LanguageCollection
         End If
     End Sub
 	
-    Public Sub addItem(lang As String, ByRef clan As Language)
+    Public Sub addItem(lang As String, ByRef item As Language)
         If (m_Languages.ContainsKey(lang)) Then
             Dim table As Hashtable = CType (m_Languages.Item(lang), Hashtable)
             ' Hashtable.Add throws on a repeated ID within one language.
-            table.Add(clan.ID, clan.Value)
+            table.Add(item.ID, item.Value)
         End If
     End Sub
 	

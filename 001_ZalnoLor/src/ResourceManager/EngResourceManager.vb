@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Windows.Forms
-Imports System.Runtime.Remoting.Metadata.W3cXsd2001
 
 Namespace ResourceManager
 Public Class EngResourceManager
@@ -29,7 +28,7 @@ Public Class EngResourceManager
 
     ' If the resource is not found the stream is Nothing, and this throws before the Try block.
     Dim reader As BinaryReader = New BinaryReader(assembly.GetManifestResourceStream(assemblyName))
-    Dim buffer As Byte() = New Byte(255) {}
+    Dim buffer As Byte()
     Dim filer As FileStream = Nothing
     Try
       If Not System.IO.Directory.Exists(dir) Then

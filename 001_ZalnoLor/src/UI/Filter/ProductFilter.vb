@@ -182,14 +182,14 @@ Namespace UI.Filter
         Public Overrides Sub Filter(ByRef node As TreeNode, ByVal item As Data.CatComp)
             MyBase.Filter(node, item)
 
-            Dim _tmpNodeString As New TreeNode
+            Dim text As String = ""
             For Each _filter As ProductFilter In m_FilterList
                 Dim _tmpNode As New TreeNode
                 _filter.Filter(_tmpNode, item)
-                _tmpNodeString.Text += _tmpNode.Text + "  ---  "
+                text += _tmpNode.Text + "  ---  "
             Next
 
-            node.Text = _tmpNodeString.Text
+            node.Text = text
 
         End Sub
 

@@ -88,8 +88,6 @@ Namespace UI.Filter
 
             End If
 
-            Dim hasError As Boolean = item.StructureError
-
             If item.Selected Then
                 node.BackColor = SelectedBackgroundColor
             Else
