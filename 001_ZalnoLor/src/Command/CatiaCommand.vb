@@ -105,7 +105,7 @@ Namespace Command
 
         Protected Overridable Sub iterate(ByRef product As CatProduct)
 
-            Dim i As CatComp
+            Dim item As CatComp
             Dim c_Start As Integer
             Dim c_End As Integer
             Dim c_Step As Integer
@@ -122,22 +122,22 @@ Namespace Command
                 c_End = product.Items.Count - 1
             End If
 
-            Dim l As Integer
-            For l = c_Start To c_End Step c_Step
+            Dim index As Integer
+            For index = c_Start To c_End Step c_Step
 
                 ' Checked only before each child. Once set, the rest is skipped, but a product
                 ' whose last child set it is still passed on after its loop.
                 If m_StopIterating Then Return
 
-                i = product.Item(l)
+                item = product.Item(index)
 
-                If TypeOf i Is CatProduct Then
+                If TypeOf item Is CatProduct Then
 
                     'rekursiv
-                    Me.iterate(CType(i, CatProduct))
+                    Me.iterate(CType(item, CatProduct))
 
                 Else
-                    Me.preChangeComponent(i)
+                    Me.preChangeComponent(item)
 
                 End If
 
