@@ -15,14 +15,12 @@ Namespace Patterns
 		End Sub
 
 		Public Sub removeObserver(ByVal observer As IObserver)
-			If IsNothing(m_Observers) Then : Exit Sub
-			End If
+			If IsNothing(m_Observers) Then Exit Sub
 			Call m_Observers.Remove(observer)
 		End Sub
 
 		Protected Sub notifyChanged(ByVal type As String, ByRef obj As ObserverArg)
-			If IsNothing(m_Observers) Then : Exit Sub
-			End If
+			If IsNothing(m_Observers) Then Exit Sub
 			Dim observer As IObserver
 			For Each observer In m_Observers
 				Call observer.Update(type, obj)

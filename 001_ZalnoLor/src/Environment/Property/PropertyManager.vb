@@ -114,16 +114,16 @@ Namespace Environment.Property
             Dim propCol As New PropertyCollection
             Dim propArr As New ArrayList
             ' Hashtable order is not defined, so the order of entries in the file can vary.
-            For Each key As Object In m_PropertyList.Values
-                propArr.Add(key)
+            For Each prop As Object In m_PropertyList.Values
+                propArr.Add(prop)
             Next
             propCol.Properties = propArr
 
             ' Without every concrete type, the serializer cannot write items typed as
             ' BaseProperty.
             Dim types As New List(Of Type)
-            For Each key As Object In m_PropertyList.Values
-                types.Add(key.GetType)
+            For Each prop As Object In m_PropertyList.Values
+                types.Add(prop.GetType)
             Next
             Dim Serializer As New Xml.Serialization.XmlSerializer(GetType(PropertyCollection), types.ToArray)
             Dim writer As New IO.StreamWriter(m_Location & m_File)
@@ -139,8 +139,8 @@ Namespace Environment.Property
             If (Not IO.File.Exists(m_Location & m_File)) Then Return
 
             Dim types As New List(Of Type)
-            For Each key As Object In m_PropertyList.Values
-                types.Add(key.GetType)
+            For Each prop As Object In m_PropertyList.Values
+                types.Add(prop.GetType)
             Next
             Dim reader As New IO.StreamReader(m_Location & m_File)
             Dim Serializer As New Xml.Serialization.XmlSerializer(GetType(PropertyCollection), types.ToArray)
@@ -156,8 +156,8 @@ Namespace Environment.Property
 
             ' Loaded instances replace the registered ones by name. Objects fetched earlier with
             ' getProperty keep their old values, and no change event is raised.
-            For Each key As BaseProperty In propCol.Properties
-                m_PropertyList.Item(key.Name) = key
+            For Each prop As BaseProperty In propCol.Properties
+                m_PropertyList.Item(prop.Name) = prop
             Next
             reader.Close()
 
